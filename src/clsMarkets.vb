@@ -142,6 +142,80 @@ errHandler:
 		Resume Next
 	End Function
 	
+	''' <summary>
+	''' Reads fixed 976-byte records: Boolean 2 + Integer 4 (IDCode) + Title 80 + Editor 50 +
+	''' Email 80 + Phone 30 + Fax 30 + URL 100 + four address lines of 50 + Comments 200 +
+	''' Guidelines 200. A text field holding "-" is empty.
+	''' </summary>
+	Public Function ImportV2New(ByVal MarketDatFile As String) As Boolean
+		On Error GoTo errHandler
+		
+		Const RecordSize As Integer = 976
+		Dim Reserved As Boolean
+		Dim IDCode As Integer
+		Dim Title(79) As Byte
+		Dim Editor(49) As Byte
+		Dim Email(79) As Byte
+		Dim Phone(29) As Byte
+		Dim Fax(29) As Byte
+		Dim URL(99) As Byte
+		Dim Address(49) As Byte
+		Dim Comments(199) As Byte
+		Dim Guidelines(199) As Byte
+		Dim i, Line As Short
+		Dim crntMarket As clsMarket
+		
+		Dim F As Short = FreeFile()
+		FileOpen(F, MarketDatFile, OpenMode.Binary, OpenAccess.Read)
+		
+		For i = 1 To LOF(F) \ RecordSize
+			crntMarket = New clsMarket
+			' Seek positions are 1-based, so record 2 starts at byte 977.
+			Seek(F, (i - 1) * RecordSize + 1)
+			' The reads must stay in this order to match the record layout.
+			FileGet(F, Reserved)
+			FileGet(F, IDCode)
+			crntMarket.IDCode = IDCode
+			FileGet(F, Title)
+			crntMarket.Title = SJVars.clsShared.cHtml.ByteArrayToString(Title)
+			FileGet(F, Editor)
+			crntMarket.Editor = V2Text(Editor)
+			FileGet(F, Email)
+			crntMarket.Email = V2Text(Email)
+			FileGet(F, Phone)
+			crntMarket.Phone = V2Text(Phone)
+			FileGet(F, Fax)
+			crntMarket.Fax = V2Text(Fax)
+			FileGet(F, URL)
+			crntMarket.URL = V2Text(URL)
+			For Line = 1 To 4
+				FileGet(F, Address)
+				crntMarket.Address(Line) = V2Text(Address)
+			Next 
+			FileGet(F, Comments)
+			crntMarket.Comments = V2Text(Comments)
+			FileGet(F, Guidelines)
+			crntMarket.Guidelines = V2Text(Guidelines)
+			
+			AddMarket(crntMarket)
+		Next 
+		
+		FileClose(F)
+		ImportV2New = True
+		
+exitHandler: 
+		Exit Function
+errHandler: 
+		SJVars.clsShared.cLog.AddAction(Err(), System.Reflection.MethodBase.GetCurrentMethod())
+		Resume Next
+	End Function
+	
+	' A Sonar2 text field, where "-" stands for empty
+	Private Function V2Text(ByRef Field() As Byte) As String
+		V2Text = SJVars.clsShared.cHtml.ByteArrayToString(Field)
+		If V2Text = "-" Then V2Text = ""
+	End Function
+	
 	Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
 		Return Markets.GetEnumerator
 	End Function

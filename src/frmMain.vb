@@ -102,11 +102,11 @@ Friend Class frmMain
 
         'Check command line args to see if there's a file specified
         Dim FileToOpen As String
-        ' My.Application.CommandLineArgs excludes the program path, so this uses the second
-        ' argument. With a single argument, startup falls through to the most recent file.
-        If My.Application.CommandLineArgs.Count > 1 Then
+        ' My.Application.CommandLineArgs excludes the program path, so the first argument is the
+        ' file to open.
+        If My.Application.CommandLineArgs.Count > 0 Then
             'Command line args exist
-            FileToOpen = My.Application.CommandLineArgs(1)
+            FileToOpen = My.Application.CommandLineArgs(0)
             If Not cProject.LoadProj(FileToOpen) Then
                 cLog.AddAction("Failed to load project from commandline", "", "")
                 cLog.AddAction(FileToOpen, "", "")

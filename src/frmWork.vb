@@ -273,7 +273,7 @@ Err_Handler:
 
         Dim w As clsWork
 
-        w = cProject.Work(IDCode)
+        w = cProject.WorkByID(IDCode)
         txtComments.Text = w.Comments
         txtDescription.Text = w.Description
         txtGenre.Text = w.Genre

@@ -16,7 +16,7 @@ Module modFillSubsList
         For Each cSub In cProject.Subs
             ' Every submission must point to an existing work and market, because their titles are
             ' read here.
-            Work = cProject.Work(cSub.WorkID)
+            Work = cProject.WorkByID(cSub.WorkID)
             cMarket = cProject.MarketByID(cSub.MarketID)
             lineAdd = Trim(Work.Title) & " to " & Trim(cMarket.Title) & " on " & cDateSubs.ShortFormatDate(cSub.DateSent)
             ' A return date at or before the OLE zero date counts as not returned, so the line

@@ -1,0 +1,51 @@
+''' <summary>
+''' The main window's list, filled by frmMain's own FillList through its filter combo.
+''' </summary>
+Public Class MainListTests
+    Implements IDisposable
+
+    Private Main As frmMain
+    Private Folder As String = NewTempFolder()
+
+    Public Sub New()
+        Main = New frmMain
+        Main.Show()
+        Main.TimerUpdate.Enabled = False
+        NewProject(Folder)
+        Dim Mag As clsMarket = AddMarket("Mag")
+        AddSub(AddWork("A sold"), Mag, #1/1/2021#, #2/1/2021#, True, 20)
+        AddSub(AddWork("B out"), Mag, #1/1/2021#)
+        AddSub(AddWork("C returned"), Mag, #1/1/2021#, #2/1/2021#)
+        AddWork("D never sent")
+        AddSub(AddWork("E trunked", True), Mag, #1/1/2021#, #2/1/2021#)
+        AddWork("F trunked unsent", True)
+        Dim G As clsWork = AddWork("G sold then out")
+        AddSub(G, Mag, #1/1/2020#, #2/1/2020#, True, 5)
+        AddSub(G, Mag, #1/1/2022#)
+    End Sub
+
+    Private Function Shown(ByVal Filter As Integer) As String
+        Main.cmbFilter.SelectedIndex = -1
+        Main.cmbFilter.SelectedIndex = Filter
+        Dim Titles As New List(Of String)
+        For Each Item As ListViewItem In Main.ListView1.Items
+            Titles.Add(Item.Text)
+        Next
+        Titles.Sort()
+        Return String.Join("|", Titles)
+    End Function
+
+    <Fact>
+    Public Sub EachFilterShowsItsWorks()
+        Assert.Equal("A sold|B out|C returned|D never sent|E trunked|F trunked unsent|G sold then out", Shown(0))
+        Assert.Equal("A sold|G sold then out", Shown(1))
+        Assert.Equal("C returned|D never sent", Shown(2))
+        Assert.Equal("B out|G sold then out", Shown(3))
+        Assert.Equal("E trunked|F trunked unsent", Shown(4))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Main.Hide()
+        Main.Dispose()
+    End Sub
+End Class

@@ -1,0 +1,112 @@
+''' <summary>
+''' Shared set-up for the tests: a scratch folder, a sample project, and a driver that answers
+''' the program's modal windows the way a user would.
+''' </summary>
+Module TestHelpers
+
+    Public Function NewTempFolder() As String
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), "sonar3test_" & Guid.NewGuid.ToString("N"))
+        Directory.CreateDirectory(Folder)
+        Return Folder
+    End Function
+
+    Public Function AddMarket(ByVal Title As String) As clsMarket
+        Dim m As New clsMarket
+        m.Title = Title
+        cProject.AddMarket(m)
+        Return m
+    End Function
+
+    Public Function AddWork(ByVal Title As String, Optional ByVal Trunked As Boolean = False) As clsWork
+        Dim w As New clsWork
+        w.Title = Title
+        w.Trunked = Trunked
+        cProject.AddWork(w)
+        Return w
+    End Function
+
+    ''' <summary>
+    ''' DateBack Nothing means no response yet, stored as frmSubEntry stores it.
+    ''' </summary>
+    Public Function AddSub(ByVal Work As clsWork, ByVal Market As clsMarket, ByVal Sent As Date, Optional ByVal Back As Date? = Nothing, Optional ByVal Sale As Boolean = False, Optional ByVal Payment As Double = 0) As clsSub
+        Dim s As New clsSub
+        s.WorkID = Work.IDCode
+        s.MarketID = Market.IDCode
+        s.DateSent = Sent
+        s.Dateback = If(Back.HasValue, Back.Value, Date.FromOADate(-1))
+        s.Sale = Sale
+        s.Payment = Payment
+        cProject.AddSub(s)
+        Return s
+    End Function
+
+    ''' <summary>
+    ''' A fresh project saved as Folder/test.sonar3.
+    ''' </summary>
+    Public Function NewProject(ByVal Folder As String) As String
+        Dim Filename As String = Path.Combine(Folder, "test.sonar3")
+        cProject = New clsProject
+        cProject.SaveAs(Filename)
+        Return Filename
+    End Function
+
+    ''' <summary>
+    ''' Runs each step once the modal window it waits for is open: the step's test picks the
+    ''' window, its action clicks what a user would click.
+    ''' </summary>
+    Public Class DialogDriver
+        Implements IDisposable
+
+        Private WithEvents Ticker As New Timer
+        Private Steps As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
+
+        Public Sub New()
+            Ticker.Interval = 50
+            Ticker.Start()
+        End Sub
+
+        Public Sub Answer(ByVal Which As Func(Of Form, Boolean), ByVal Act As Action(Of Form))
+            Steps.Enqueue(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(Which, Act))
+        End Sub
+
+        ''' <summary>
+        ''' Presses the button with this text on an open message box.
+        ''' </summary>
+        Public Sub AnswerMessageBox(ByVal ButtonText As String)
+            Answer(Function(f) f.GetType.Name.Contains("MessageBox"),
+                   Sub(f) ClickButton(f, ButtonText))
+        End Sub
+
+        Public ReadOnly Property Pending() As Integer
+            Get
+                Return Steps.Count
+            End Get
+        End Property
+
+        Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+            If Steps.Count = 0 Then Exit Sub
+            For Each f As Form In Application.OpenForms
+                If f.Visible AndAlso Steps.Peek.Key.Invoke(f) Then
+                    Steps.Dequeue.Value.Invoke(f)
+                    Exit Sub
+                End If
+            Next
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Ticker.Dispose()
+        End Sub
+    End Class
+
+    Public Function ClickButton(ByVal Parent As Control, ByVal Text As String) As Boolean
+        For Each c As Control In Parent.Controls
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = Text Then
+                CType(c, Button).PerformClick()
+                Return True
+            End If
+            If ClickButton(c, Text) Then Return True
+        Next
+        Return False
+    End Function
+
+End Module
