@@ -61,7 +61,7 @@ Err_Handler:
         If Dirty Then
             If MsgBox("You will lose all changes if you exit", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then Exit Sub
         End If
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click

@@ -88,11 +88,11 @@ GetOut:
         If ListView1.FocusedItem IsNot Nothing Then
             mvarSelectedID = CInt(ListView1.FocusedItem.Tag)
         End If
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub frmPickItem_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -148,8 +148,8 @@ ErrHandler:
             End If
         End If
 
-        ' The form is hidden, not closed, which ends ShowDialog and leaves the instance reusable.
-        Me.Hide()
+        ' Closing a modal form ends ShowDialog without disposing it, so the instance stays reusable.
+        Me.Close()
         Exit Sub
 ErrHandler:
         SJVars.clsShared.cLog.AddAction(Err, System.Reflection.MethodInfo.GetCurrentMethod)

@@ -119,7 +119,7 @@ Err_cmdEdit_Click:
     End Sub
 
     Private Sub cmdExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdExit.Click
-        Me.Hide()
+        Me.Close()
         cDelay.DoEvents()
     End Sub
 
@@ -184,7 +184,7 @@ Err_FillCombo:
         Resume Next
     End Sub
 
-    Private Sub ListView1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ListView1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListView1.DoubleClick
         On Error GoTo Err_DoubleClick
 
         If ListView1.FocusedItem Is Nothing Then Exit Sub

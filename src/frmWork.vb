@@ -145,9 +145,9 @@ Err_Handler:
             If x = MsgBoxResult.Cancel Then Exit Sub
         End If
 
-        ' The form is only hidden, not closed. The caller keeps the instance, and FormClosing
-        ' stores the window settings.
-        Me.Hide()
+        ' Closing a modal form ends ShowDialog without disposing it. The caller keeps the
+        ' instance, and FormClosing stores the window settings.
+        Me.Close()
 
         Exit Sub
 Err_Handler:
