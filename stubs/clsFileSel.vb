@@ -38,30 +38,30 @@ Namespace SJVars
 
     Public Class clsGetDate
         ''' <summary>
-        ''' A modal calendar. Cancel gives the OLE zero date, which callers take as no change.
+        ''' A modal date picker. Cancel gives the OLE zero date, which callers take as no change.
         ''' </summary>
         Public Function GetDate(ByVal Prompt As String, ByVal DefaultDate As Date) As Date
-            Using f As New Form, Picker As New MonthCalendar, OK As New Button, Cancel As New Button
+            Using f As New Form, Picker As New DateTimePicker, OK As New Button, Cancel As New Button
                 f.Text = Prompt
                 f.FormBorderStyle = FormBorderStyle.FixedDialog
-                f.StartPosition = FormStartPosition.CenterParent
+                f.StartPosition = FormStartPosition.CenterScreen
                 f.MinimizeBox = False
                 f.MaximizeBox = False
-                Picker.MaxSelectionCount = 1
-                Picker.SetDate(DefaultDate)
-                Picker.Location = New Drawing.Point(10, 10)
+                f.ClientSize = New Drawing.Size(300, 90)
+                Picker.Format = DateTimePickerFormat.Long
+                Picker.Value = DefaultDate
+                Picker.SetBounds(10, 12, 280, 24)
                 OK.Text = "OK"
                 OK.DialogResult = DialogResult.OK
+                OK.SetBounds(120, 52, 80, 28)
                 Cancel.Text = "Cancel"
                 Cancel.DialogResult = DialogResult.Cancel
+                Cancel.SetBounds(210, 52, 80, 28)
                 f.Controls.AddRange(New Control() {Picker, OK, Cancel})
-                f.ClientSize = New Drawing.Size(Picker.Width + 20, Picker.Height + 55)
-                OK.Location = New Drawing.Point(f.ClientSize.Width - 170, Picker.Bottom + 12)
-                Cancel.Location = New Drawing.Point(f.ClientSize.Width - 85, Picker.Bottom + 12)
                 f.AcceptButton = OK
                 f.CancelButton = Cancel
                 If f.ShowDialog() <> DialogResult.OK Then Return Date.FromOADate(0)
-                Return Picker.SelectionStart
+                Return Picker.Value.Date
             End Using
         End Function
     End Class
