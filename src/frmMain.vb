@@ -1063,7 +1063,7 @@ GetOut:
         Resume Next
     End Sub
 
-    Private Sub ViewLogFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewLogFileToolStripMenuItem.Click
+    Private Sub ViewLogFileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewLogFileToolStripMenuItem.Click, ViewLogFileToolStripMenuItem1.Click
         ' Flush pending actions first so the opened log includes them.
         cLog.WriteActionsToLog()
         cFile.RunFile(cLog.CurrentLogFilename)

@@ -77,6 +77,26 @@ Module TestHelpers
                    Sub(f) ClickButton(f, ButtonText))
         End Sub
 
+        ''' <summary>
+        ''' Types the file name into an open file dialog and presses its button.
+        ''' </summary>
+        Public Sub AnswerFileDialog(ByVal Filename As String, ByVal ButtonText As String)
+            Answer(Function(f) f.GetType.FullName = "System.Windows.Forms.CommonDialog+DialogForm",
+                   Sub(f)
+                       FirstComboBox(f).Text = Filename
+                       ClickButton(f, ButtonText)
+                   End Sub)
+        End Sub
+
+        Private Function FirstComboBox(ByVal Parent As Control) As ComboBox
+            For Each c As Control In Parent.Controls
+                If TypeOf c Is ComboBox AndAlso CType(c, ComboBox).DropDownStyle = ComboBoxStyle.DropDown Then Return CType(c, ComboBox)
+                Dim Inner As ComboBox = FirstComboBox(c)
+                If Inner IsNot Nothing Then Return Inner
+            Next
+            Return Nothing
+        End Function
+
         Public ReadOnly Property Pending() As Integer
             Get
                 Return Steps.Count
@@ -107,6 +127,18 @@ Module TestHelpers
             If ClickButton(c, Text) Then Return True
         Next
         Return False
+    End Function
+
+    ''' <summary>
+    ''' What a window says: its caption and the text it draws itself, as Mono's message box
+    ''' does.
+    ''' </summary>
+    Public Function AllText(ByVal f As Form) As String
+        Dim Said As String = f.Text
+        For Each Field As Reflection.FieldInfo In f.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If Field.FieldType Is GetType(String) Then Said &= " " & CStr(Field.GetValue(f))
+        Next
+        Return Said
     End Function
 
 End Module
