@@ -346,8 +346,8 @@ GetOut:
 
         'below here the FocusedItem is not nothing, so it's safe
         If Not ListView1.FocusedItem Is Nothing Then
-            'search from here to the end
-            For x = ListView1.FocusedItem.Index To ListView1.Items.Count - 1
+            'search from the item after this one to the end
+            For x = ListView1.FocusedItem.Index + 1 To ListView1.Items.Count - 1
                 ' CompareMethod.Text makes the match case-insensitive. Only the Title column (item
                 ' Text) is searched.
                 If InStr(1, ListView1.Items(x).Text, FindText, CompareMethod.Text) > 0 Then

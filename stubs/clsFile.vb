@@ -115,6 +115,11 @@ Namespace SJVars
             Try
                 Dim Info As New ProcessStartInfo(Filename)
                 Info.UseShellExecute = True
+                If Environment.OSVersion.Platform = PlatformID.Unix Then
+                    ' Mono's shell execute finds no handler there, so the desktop's opener is called.
+                    Info = New ProcessStartInfo("xdg-open", """" & Filename & """")
+                    Info.UseShellExecute = False
+                End If
                 Process.Start(Info)
                 clsShared.cLog.AddAction("Opened " & Filename)
             Catch ex As Exception

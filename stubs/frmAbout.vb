@@ -95,7 +95,7 @@ Namespace Spacejock
                 DialogResult = DialogResult.OK
             Else
                 cLog.AddAction("Registration refused for " & txtName.Text)
-                MsgBox("Registration can't be checked in this build, so the program stays unregistered.")
+                MsgBox("Registration can't be checked in this build, so the program stays unregistered.", MsgBoxStyle.OkOnly, Text)
             End If
         End Sub
     End Class
