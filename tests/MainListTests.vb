@@ -8,9 +8,7 @@ Public Class MainListTests
     Private Folder As String = NewTempFolder()
 
     Public Sub New()
-        Main = New frmMain
-        Main.Show()
-        Main.TimerUpdate.Enabled = False
+        Main = OpenMainWindow()
         NewProject(Folder)
         Dim Mag As clsMarket = AddMarket("Mag")
         AddSub(AddWork("A sold"), Mag, #1/1/2021#, #2/1/2021#, True, 20)
@@ -45,7 +43,6 @@ Public Class MainListTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Hide()
-        Main.Dispose()
+        CloseMainWindow(Main)
     End Sub
 End Class

@@ -8,9 +8,7 @@ Public Class ReportTests
     Private Folder As String = NewTempFolder()
 
     Public Sub New()
-        Main = New frmMain
-        Main.Show()
-        Main.TimerUpdate.Enabled = False
+        Main = OpenMainWindow()
         NewProject(Folder)
         Dim Mag As clsMarket = AddMarket("Mag, Inc")
         Dim Sold As clsWork = AddWork("Sold ""One""")
@@ -48,7 +46,6 @@ Public Class ReportTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Hide()
-        Main.Dispose()
+        CloseMainWindow(Main)
     End Sub
 End Class

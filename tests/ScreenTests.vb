@@ -10,27 +10,13 @@ Public Class ScreenTests
     Private Story As clsWork
 
     Public Sub New()
-        Main = New frmMain
-        Main.Show()
-        Main.TimerUpdate.Enabled = False
+        Main = OpenMainWindow()
         Filename = NewProject(NewTempFolder())
         Mag = AddMarket("Mag")
         Zine = AddMarket("Zine")
         Story = AddWork("Story")
         AddSub(Story, Mag, #1/2/2021#, #2/3/2021#, True, 10)
         AddSub(Story, Zine, #3/4/2021#)
-    End Sub
-
-    Private Shared Function IsPicker(ByVal f As Form) As Boolean
-        Return TypeOf f Is frmPickItem
-    End Function
-
-    Private Shared Sub PickTag(ByVal f As Form, ByVal ID As Integer)
-        Dim List As ListView = CType(f, frmPickItem).ListView1
-        For Each Item As ListViewItem In List.Items
-            If CInt(Item.Tag) = ID Then List.FocusedItem = Item
-        Next
-        ClickButton(f, "Select")
     End Sub
 
     <Fact>
@@ -104,7 +90,6 @@ Public Class ScreenTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Main.Hide()
-        Main.Dispose()
+        CloseMainWindow(Main)
     End Sub
 End Class

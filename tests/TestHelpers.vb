@@ -41,6 +41,21 @@ Module TestHelpers
     End Function
 
     ''' <summary>
+    ''' The main window, started as the program starts it, without its update timer.
+    ''' </summary>
+    Public Function OpenMainWindow() As frmMain
+        Dim Main As New frmMain
+        Main.Show()
+        Main.TimerUpdate.Enabled = False
+        Return Main
+    End Function
+
+    Public Sub CloseMainWindow(ByVal Main As frmMain)
+        Main.Hide()
+        Main.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' A fresh project saved as Folder/test.sonar3.
     ''' </summary>
     Public Function NewProject(ByVal Folder As String) As String
@@ -49,6 +64,21 @@ Module TestHelpers
         cProject.SaveAs(Filename)
         Return Filename
     End Function
+
+    Public Function IsPicker(ByVal f As Form) As Boolean
+        Return TypeOf f Is frmPickItem
+    End Function
+
+    ''' <summary>
+    ''' Focuses the pick list's item with this ID and presses Select.
+    ''' </summary>
+    Public Sub PickTag(ByVal f As Form, ByVal ID As Integer)
+        Dim List As ListView = CType(f, frmPickItem).ListView1
+        For Each Item As ListViewItem In List.Items
+            If CInt(Item.Tag) = ID Then List.FocusedItem = Item
+        Next
+        ClickButton(f, "Select")
+    End Sub
 
     ''' <summary>
     ''' Runs each step once the modal window it waits for is open: the step's test picks the
@@ -107,7 +137,9 @@ Module TestHelpers
             If Steps.Count = 0 Then Exit Sub
             For Each f As Form In Application.OpenForms
                 If f.Visible AndAlso Steps.Peek.Key.Invoke(f) Then
-                    Steps.Dequeue.Value.Invoke(f)
+                    ' Run from the message loop, so a window the step opens can be answered too.
+                    Dim Act As Action(Of Form) = Steps.Dequeue.Value
+                    f.BeginInvoke(Sub() Act.Invoke(f))
                     Exit Sub
                 End If
             Next
