@@ -42,6 +42,48 @@ Public Class MainListTests
         Assert.Equal("E trunked|F trunked unsent", Shown(4))
     End Sub
 
+    Private Sub ClickColumn(ByVal Column As Integer)
+        GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Main.ListView1, New Object() {New ColumnClickEventArgs(Column)})
+    End Sub
+
+    Private Function Column(ByVal Index As Integer) As String
+        Dim Cells As New List(Of String)
+        For Each Item As ListViewItem In Main.ListView1.Items
+            Cells.Add(Item.SubItems(Index).Text)
+        Next
+        Return String.Join("|", Cells)
+    End Function
+
+    <Fact>
+    Public Sub ColumnClicksSortAndReverse()
+        Shown(1)
+        Dim Big As clsWork = AddWork("H big sale")
+        AddSub(Big, cProject.MarketByIndex(1), #1/1/2021#, #2/1/2021#, True, 100)
+        Shown(1)
+        ClickColumn(5)
+        Assert.Equal("5.00|20.00|100.00", Column(5))
+        ClickColumn(5)
+        Assert.Equal("100.00|20.00|5.00", Column(5))
+        ClickColumn(0)
+        Assert.Equal("A sold|G sold then out|H big sale", Column(0))
+    End Sub
+
+    <Fact>
+    Public Sub DoubleClickOpensTheWork()
+        Shown(4)
+        Dim Opened As String = ""
+        Using Driver As New DialogDriver
+            Driver.Answer(Function(f) TypeOf f Is frmWork,
+                          Sub(f)
+                              Opened = CType(f, frmWork).txtTitle.Text
+                              CType(f, frmWork).cmdExit.PerformClick()
+                          End Sub)
+            Main.ListView1.FocusedItem = Main.ListView1.Items(1)
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Main.ListView1, New Object() {EventArgs.Empty})
+        End Using
+        Assert.Equal(Main.ListView1.Items(1).Text, Opened)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseMainWindow(Main)
     End Sub

@@ -3,8 +3,21 @@
 ''' </summary>
 Public Class ProjectTests
 
+    ''' <summary>
+    ''' Saved under a culture that writes a decimal comma, so numbers must not follow it.
+    ''' </summary>
     <Fact>
     Public Sub SavedProjectLoadsBackTheSameData()
+        Dim Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            SaveAndLoadBack()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
+    Private Sub SaveAndLoadBack()
         Dim Filename As String = NewProject(NewTempFolder())
         Dim m As clsMarket = AddMarket("Tales <of> ""Wonder"" & Co")
         m.Editor = "Ann & Bob"
