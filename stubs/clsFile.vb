@@ -113,14 +113,14 @@ Namespace SJVars
         ''' </summary>
         Public Sub RunFile(ByVal Filename As String)
             Try
-                Dim Info As New ProcessStartInfo(Filename)
-                Info.UseShellExecute = True
                 If Environment.OSVersion.Platform = PlatformID.Unix Then
                     ' Mono's shell execute finds no handler there, so the desktop's opener is called.
-                    Info = New ProcessStartInfo("xdg-open", """" & Filename & """")
-                    Info.UseShellExecute = False
+                    Process.Start("xdg-open", """" & Filename & """")
+                Else
+                    Dim Info As New ProcessStartInfo(Filename)
+                    Info.UseShellExecute = True
+                    Process.Start(Info)
                 End If
-                Process.Start(Info)
                 clsShared.cLog.AddAction("Opened " & Filename)
             Catch ex As Exception
                 clsShared.cLog.AddAction("Unable to open " & Filename & ": " & ex.Message)
