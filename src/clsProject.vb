@@ -382,6 +382,7 @@ HandleErrors:
         cMarkets.ImportV2New(Path & "markets.dat")
         cWorks.ImportV2New(Path & "stories.dat")
         cSubm.ImportV2New(Path & "subs.dat") 'This one needs to be last!
+        MarkWorksSoldPublished()
 
         If cProject.SaveAs(NewFile) Then ImportSonar2 = True Else ImportSonar2 = False
     End Function

@@ -192,6 +192,7 @@ errHandler:
             FileGet(F, Trunked)
             crntWork.Trunked = Trunked
             FileGet(F, Filename)
+            crntWork.Filename = cHtml.ByteArrayToString(Filename)
 
             ' temporary measure until Sonar 2.02
             If crntWork.Comments = "-" Then crntWork.Comments = ""

@@ -820,6 +820,9 @@ GetOut:
         End If
 
         ListView1.EndUpdate()
+        ' Rows are placed as they are added, before their other cells are filled, so sort once
+        ' now that every cell holds its value.
+        ListView1.Sort()
         cDelay.DoEvents()
 
         Exit Sub

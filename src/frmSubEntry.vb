@@ -159,12 +159,12 @@ ErrHandler:
     Private Sub cmdSave_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSave.Click
         'Check that we have at least 1 market and 1 work 
         On Error GoTo ErrHandler
-        If cmbMarkets.Items.Count = 0 Then
+        If modGlobals.cProject.MarketCount = 0 Then
             MsgBox("Please add a market to the database before you attempt to add a submission")
             Exit Sub
         End If
 
-        If cmbWorkTitle.Items.Count = 0 Then
+        If modGlobals.cProject.WorkCount = 0 Then
             MsgBox("Please add an item to the database before you attempt to add a submission")
             Exit Sub
         End If
@@ -194,6 +194,9 @@ ErrHandler:
             modGlobals.cProject.UpdateSub(clsTemp)
         Else
             modGlobals.cProject.AddSub(clsTemp)
+            ' Later saves from this window update the submission just added.
+            Editing = True
+            CurrentID = clsTemp.IDCode
         End If
         ' The whole project is saved on every Save. The dialog stays open with Save hidden until
         ' the next change.

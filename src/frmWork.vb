@@ -171,6 +171,9 @@ Err_Handler:
             cProject.UpdateWork(w)
         Else
             cProject.AddWork(w)
+            ' Later saves from this window update the work just added.
+            Editing = True
+            CurrentID = w.IDCode
         End If
         cProject.Save()
         ' The form stays open after saving. Only the Save button is hidden.

@@ -50,7 +50,7 @@ Public Class ImportTests
             FilePut(F, Field("SF", 20))
             FilePut(F, Field("4000", 20))
             FilePut(F, i = 2)
-            FilePut(F, Field("", 100))
+            FilePut(F, Field(If(i = 1, "C:\Stories\iron.rtf", ""), 100))
         Next
         FileClose(F)
     End Sub
@@ -71,7 +71,7 @@ Public Class ImportTests
             FilePut(F, New Date(2001, i, 10))
             FilePut(F, If(i = 1, New Date(2001, 3, 1), Date.FromOADate(0)))
             FilePut(F, i = 1)
-            FilePut(F, False)
+            FilePut(F, i = 1)
             FilePut(F, CDec(If(i = 1, 25.5, 0)))
             FilePut(F, New Byte(91) {})
         Next
@@ -86,6 +86,9 @@ Public Class ImportTests
         Dim NewFile As String = Path.Combine(Folder, "converted.sonar3")
         cProject = New clsProject
         Assert.True(cProject.ImportSonar2(Folder, NewFile))
+        Assert.True(cProject.WorkByID(201).EverSold)
+        Assert.True(cProject.WorkByID(201).EverPublished)
+        Assert.Equal("C:\Stories\iron.rtf", cProject.WorkByID(201).Filename)
 
         cProject = New clsProject
         Assert.True(cProject.LoadProj(NewFile))

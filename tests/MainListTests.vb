@@ -58,7 +58,7 @@ Public Class MainListTests
     Public Sub ColumnClicksSortAndReverse()
         Shown(1)
         Dim Big As clsWork = AddWork("H big sale")
-        AddSub(Big, cProject.MarketByIndex(1), #1/1/2021#, #2/1/2021#, True, 100)
+        AddSub(Big, cProject.MarketByIndex(1), #1/1/2023#, #2/1/2023#, True, 100)
         Shown(1)
         ClickColumn(5)
         Assert.Equal("5.00|20.00|100.00", Column(5))
@@ -66,6 +66,11 @@ Public Class MainListTests
         Assert.Equal("100.00|20.00|5.00", Column(5))
         ClickColumn(0)
         Assert.Equal("A sold|G sold then out|H big sale", Column(0))
+        ' A refill keeps the order, the work listed last included.
+        ClickColumn(1)
+        ClickColumn(1)
+        Shown(0)
+        Assert.Equal("2023-02-01|2022-01-01|2021-02-01|2021-02-01|2021-02-01|2021-01-01||", Column(1))
     End Sub
 
     <Fact>

@@ -9,16 +9,11 @@ Public Class MenuTests
     Private Main As frmMain
     Private Folder As String = NewTempFolder()
     Private Filename As String
-    Private Opened As String = Path.Combine(Folder, "opened.txt")
+    Private Opened As String = RecordOpener(Folder)
 
     Public Sub New()
         Main = OpenMainWindow()
         Filename = NewProject(Folder)
-        ' The desktop's opener is replaced by one that notes what it is handed.
-        Dim Opener As String = Path.Combine(Folder, "xdg-open")
-        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Opened & """" & vbLf)
-        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
     End Sub
 
     ''' <summary>
@@ -120,17 +115,66 @@ Public Class MenuTests
                               Dim Entry As frmSubEntry = CType(f, frmSubEntry)
                               Entry.cmbMarkets.SelectedIndex = Entry.cmbMarkets.Items.IndexOf("Other")
                               Entry.cmdSave.PerformClick()
+                              Entry.txtComments.Text = "Resaved"
+                              Entry.cmdSave.PerformClick()
                               Entry.cmdExit.PerformClick()
                           End Sub)
             Main.mnuAddSub.PerformClick()
             Assert.Equal(0, Driver.Pending)
         End Using
+        Assert.Equal(1, cProject.SubCount)
         Dim Added As clsSub = cProject.SubByIndex(1)
+        Assert.Equal("Resaved", Added.Comments)
         Assert.Equal(Story.IDCode, Added.WorkID)
         Assert.Equal(Other.IDCode, Added.MarketID)
         Assert.Equal(Today, Added.DateSent)
         Assert.Equal(Date.FromOADate(-1), Added.Dateback)
         Assert.Contains("Sent to Other", Main.ListView1.Items(0).SubItems(2).Text)
+    End Sub
+
+    <Fact>
+    Public Sub SubmissionIsRefusedWhileTheProjectHasNoMarket()
+        AddWork("Story")
+        Dim Said As String = ""
+        Using Driver As New DialogDriver
+            Driver.Answer(Function(f) TypeOf f Is frmSubEntry,
+                          Sub(f)
+                              Dim Entry As frmSubEntry = CType(f, frmSubEntry)
+                              Entry.txtComments.Text = "First try"
+                              Entry.cmdSave.PerformClick()
+                              Entry.cmdExit.PerformClick()
+                          End Sub)
+            Driver.Answer(Function(f) f.GetType.Name.Contains("MessageBox"),
+                          Sub(f)
+                              Said = AllText(f)
+                              ClickButton(f, "OK")
+                          End Sub)
+            Driver.AnswerMessageBox("OK")
+            Main.mnuAddSub.PerformClick()
+            Assert.Equal(0, Driver.Pending)
+        End Using
+        Assert.Contains("add a market", Said)
+        Assert.Equal(0, cProject.SubCount)
+    End Sub
+
+    <Fact>
+    Public Sub WorkSavedTwiceFromTheAddWindowIsAddedOnce()
+        Using Driver As New DialogDriver
+            Driver.Answer(Function(f) TypeOf f Is frmWork,
+                          Sub(f)
+                              Dim Window As frmWork = CType(f, frmWork)
+                              Window.txtTitle.Text = "Tale"
+                              Window.cmdSave.PerformClick()
+                              Window.txtWords.Text = "3000"
+                              Window.cmdSave.PerformClick()
+                              Window.cmdExit.PerformClick()
+                          End Sub)
+            Main.mnuAddWork.PerformClick()
+            Assert.Equal(0, Driver.Pending)
+        End Using
+        Assert.Equal(1, cProject.WorkCount)
+        Assert.Equal("3000", cProject.WorkByIndex(1).Words)
+        Assert.Single(Main.ListView1.Items.Cast(Of ListViewItem).Where(Function(Item) Item.Text = "Tale"))
     End Sub
 
     <Fact>

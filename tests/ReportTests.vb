@@ -10,6 +10,7 @@ Public Class ReportTests
     Public Sub New()
         Main = OpenMainWindow()
         NewProject(Folder)
+        RecordOpener(Folder)
         Dim Mag As clsMarket = AddMarket("Mag, Inc")
         Dim Sold As clsWork = AddWork("Sold ""One""")
         Sold.Words = "1200"

@@ -65,6 +65,19 @@ Module TestHelpers
         Return Filename
     End Function
 
+    ''' <summary>
+    ''' Replaces the desktop's opener with one that notes what it is handed in Folder/opened.txt,
+    ''' which it returns.
+    ''' </summary>
+    Public Function RecordOpener(ByVal Folder As String) As String
+        Dim Opened As String = Path.Combine(Folder, "opened.txt")
+        Dim Opener As String = Path.Combine(Folder, "xdg-open")
+        File.WriteAllText(Opener, "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & Opened & """" & vbLf)
+        Process.Start("chmod", "+x """ & Opener & """").WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Folder & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Opened
+    End Function
+
     Public Function IsPicker(ByVal f As Form) As Boolean
         Return TypeOf f Is frmPickItem
     End Function
