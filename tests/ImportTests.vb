@@ -158,19 +158,14 @@ Public Class ImportTests
         NewProject(Folder)
         Dim Csv As String = Path.Combine(Folder, "subs.csv")
         File.WriteAllLines(Csv, New String() {"MarketTitle,StoryTitle,DateBack", "Mag,Tale,2020-01-01"})
-        Dim Said As String = ""
         Using Driver As New DialogDriver
-            Driver.Answer(Function(f) f.GetType.Name.Contains("MessageBox"),
-                          Sub(f)
-                              Said = AllText(f)
-                              ClickButton(f, "OK")
-                          End Sub)
+            Driver.AnswerMessageBox("OK")
             Driver.AnswerMessageBox("OK")
             ImportSubs(Csv)
             Assert.Equal(0, Driver.Pending)
+            Assert.Contains("DateSent", Driver.Said(0))
         End Using
 
-        Assert.Contains("DateSent", Said)
         Assert.Equal(0, cProject.MarketCount + cProject.WorkCount + cProject.SubCount)
     End Sub
 

@@ -135,7 +135,6 @@ Public Class MenuTests
     <Fact>
     Public Sub SubmissionIsRefusedWhileTheProjectHasNoMarket()
         AddWork("Story")
-        Dim Said As String = ""
         Using Driver As New DialogDriver
             Driver.Answer(Function(f) TypeOf f Is frmSubEntry,
                           Sub(f)
@@ -144,16 +143,12 @@ Public Class MenuTests
                               Entry.cmdSave.PerformClick()
                               Entry.cmdExit.PerformClick()
                           End Sub)
-            Driver.Answer(Function(f) f.GetType.Name.Contains("MessageBox"),
-                          Sub(f)
-                              Said = AllText(f)
-                              ClickButton(f, "OK")
-                          End Sub)
+            Driver.AnswerMessageBox("OK")
             Driver.AnswerMessageBox("OK")
             Main.mnuAddSub.PerformClick()
             Assert.Equal(0, Driver.Pending)
+            Assert.Contains("add a market", Driver.Said(0))
         End Using
-        Assert.Contains("add a market", Said)
         Assert.Equal(0, cProject.SubCount)
     End Sub
 

@@ -113,12 +113,18 @@ Module TestHelpers
         End Sub
 
         ''' <summary>
-        ''' Presses the button with this text on an open message box.
+        ''' Presses the button with this text on an open message box, once what it says is noted in
+        ''' Said.
         ''' </summary>
         Public Sub AnswerMessageBox(ByVal ButtonText As String)
             Answer(Function(f) f.GetType.Name.Contains("MessageBox"),
-                   Sub(f) ClickButton(f, ButtonText))
+                   Sub(f)
+                       Said.Add(AllText(f))
+                       ClickButton(f, ButtonText)
+                   End Sub)
         End Sub
+
+        Public ReadOnly Said As New List(Of String)
 
         ''' <summary>
         ''' Types the file name into an open file dialog and presses its button.
