@@ -135,7 +135,7 @@ Friend Class clsMarket
 		mvarEmail = ""
 		mvarFax = ""
 		mvarGuidelines = ""
-		mvarPhone = "'"
+		mvarPhone = ""
 		mvarTitle = ""
 		mvarURL = ""
 		mvarLastUpdated = Date.FromOADate(0)

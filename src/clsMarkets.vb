@@ -149,6 +149,7 @@ errHandler:
 	''' </summary>
 	Public Function ImportV2New(ByVal MarketDatFile As String) As Boolean
 		On Error GoTo errHandler
+		ImportV2New = True
 		
 		Const RecordSize As Integer = 976
 		Dim Reserved As Boolean
@@ -201,11 +202,11 @@ errHandler:
 		Next 
 		
 		FileClose(F)
-		ImportV2New = True
 		
 exitHandler: 
 		Exit Function
 errHandler: 
+		ImportV2New = False
 		SJVars.clsShared.cLog.AddAction(Err(), System.Reflection.MethodBase.GetCurrentMethod())
 		Resume Next
 	End Function

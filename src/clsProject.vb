@@ -307,20 +307,19 @@ HandleErrors:
             If Not OutFile Is Nothing Then
                 OutFile.WriteLine("<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "iso-8859-1" & Chr(34) & "?>")
                 OutFile.WriteLine("<SONAR3>")
-                cMarkets.WriteXML(OutFile)
-                cWorks.WriteXML(OutFile)
-                cSubm.WriteXML(OutFile)
+                ' And, unlike AndAlso, writes every section even after one fails.
+                Save = cMarkets.WriteXML(OutFile) And cWorks.WriteXML(OutFile) And cSubm.WriteXML(OutFile)
                 OutFile.WriteLine("</SONAR3>")
 
                 OutFile.Close()
 
-                Save = True
                 ' Only remembered as the most recent file once the write has finished.
                 cSettings.sSet("MostRecentFile", CurrentFilename)
             Else
                 Save = False
             End If
         Catch ex As Exception
+            Save = False
             cLog.AddAction(ex, System.Reflection.MethodBase.GetCurrentMethod)
         End Try
 

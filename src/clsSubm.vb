@@ -128,6 +128,7 @@ HandleErrors:
 
     Public Function ImportV2New(ByVal SubDatFile As String) As Boolean
         On Error GoTo HandleErrors
+        ImportV2New = True
 
         Dim OldFileChan As Short
         Dim Deleted As Boolean
@@ -152,9 +153,8 @@ HandleErrors:
         FileOpen(OldFileChan, SubDatFile, OpenMode.Binary, OpenAccess.Read)
         Dim CurSub As Integer
         Dim NumberOfSubs As Integer
-        ' Records are a fixed 334 bytes. CInt rounds to the nearest whole number, so a 1000-byte
-        ' file gives 3 records, while 668 bytes gives 2.
-        NumberOfSubs = CInt(LOF(OldFileChan) / 334)
+        ' Records are a fixed 334 bytes, and a trailing part record is not read.
+        NumberOfSubs = LOF(OldFileChan) \ 334
 
         For CurSub = 1 To NumberOfSubs
             c = New clsSub
@@ -191,11 +191,12 @@ HandleErrors:
                 c.Comments = Data
             End If
 
-            AddSub(c)
+            If Not Deleted Then AddSub(c)
         Next CurSub
         FileClose(OldFileChan)
         Exit Function
 HandleErrors:
+        ImportV2New = False
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
         Resume Next
     End Function

@@ -153,6 +153,7 @@ errHandler:
     ''' </summary>
     Public Function ImportV2New(ByVal WorkDatFile As String) As Boolean
         On Error GoTo errHandler
+        ImportV2New = True
 
         Dim Reserved As Boolean
         Dim IDCode As Integer
@@ -169,8 +170,8 @@ errHandler:
         Dim F As Short = FreeFile()
         FileOpen(F, WorkDatFile, OpenMode.Binary, OpenAccess.Read)
 
-        ' For example, a 1644-byte file gives 3 records.
-        Dim numEntries As Integer = CInt(LOF(F) / 548)
+        ' For example, a 1644-byte file gives 3 records, and a trailing part record is not read.
+        Dim numEntries As Integer = LOF(F) \ 548
         For i As Integer = 1 To numEntries
             crntWork = New clsWork
             ' Seek positions are 1-based, so record 2 starts at byte 549.
@@ -209,7 +210,9 @@ errHandler:
 
         Exit Function
 errHandler:
-        ' The error is logged and reading resumes with the next statement.
+        ' The error is logged, the import reports failure, and reading resumes with the next
+        ' statement.
+        ImportV2New = False
         cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod())
         Resume Next
 

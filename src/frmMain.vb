@@ -1008,6 +1008,8 @@ GetOut:
             cSubs.NormalMouse()
 
         Catch ex
+            cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
+            cSubs.NormalMouse()
         End Try
     End Sub
 

@@ -87,8 +87,8 @@ Err_Handler:
 
         Exit Sub
 Err_Handler:
+        ' A failed add or update stops here, so Save stays showing.
         clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
-        Resume Next
     End Sub
 
     Private Sub frmMarket_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing

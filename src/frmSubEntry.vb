@@ -15,8 +15,8 @@ Friend Class frmSubEntry
     '  we just need its ID
     Private Editing As Boolean
     ''' <summary>
-    ''' This is set only by ShowSub and is never cleared here. It locks the work and market choices,
-    ''' and saving takes the update path.
+    ''' This is set by ShowSub and cleared by the other entry points. It locks the work and market
+    ''' choices, and saving takes the update path.
     ''' </summary>
     Private LimitedEditing As Boolean
 
@@ -37,6 +37,7 @@ ErrHandler:
     Public Sub AddSub()
         On Error GoTo ErrHandler
         Editing = False
+        LimitedEditing = False
         CurrentID = -1
         SetupForm()
         Call ShowDialog()     ' show modally
@@ -49,6 +50,7 @@ ErrHandler:
     Public Sub AddSubWithWorkID(ByVal WorkID As Integer)
         On Error GoTo ErrHandler
         Editing = False
+        LimitedEditing = False
         SetupForm()
         CurrentID = -1
         Dim i As Integer
@@ -73,6 +75,7 @@ ErrHandler:
     Public Sub EditSub(ByVal SubIDCode As Integer)
         On Error GoTo ErrHandler
         Editing = True
+        LimitedEditing = False
         SetupForm()
         CurrentID = SubIDCode
         DataToForm(SubIDCode)
@@ -204,8 +207,8 @@ ErrHandler:
         MakeClean()
         Exit Sub
 ErrHandler:
+        ' A failed add or update stops here, so Save stays showing.
         SJVars.clsShared.cLog.AddAction(Err, System.Reflection.MethodInfo.GetCurrentMethod)
-        Resume Next
     End Sub
 
     Private Sub MakeDirty()
@@ -220,12 +223,16 @@ ErrHandler:
 
     Private Sub SetupForm()
         On Error GoTo ErrHandler
-        ' This syncs the response controls with chkResponse, which keeps its state from any
-        ' earlier showing of this instance.
+        ' Each showing starts with no response, sale or publication, and this syncs the response
+        ' controls with chkResponse.
+        chkResponse.CheckState = CheckState.Unchecked
+        chkPublished.CheckState = CheckState.Unchecked
+        chkSale.CheckState = CheckState.Unchecked
         CheckResponseChecked()
         FillWorkCombo()
         FillMarketCombo()
         txtComments.Text = ""
+        txtPayment.Text = "0.00"
         ' Filling the combos and clearing the comments fire the change handlers. Clearing after
         ' them leaves Save hidden until the user edits.
         MakeClean()

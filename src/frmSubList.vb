@@ -229,7 +229,7 @@ Err_DoubleClick:
         Dim cwork As clsWork
 
         ListView1.Items.Clear()
-        ListView1.Columns(1).Text = "Work"
+        ListView1.Columns(1).Text = If(ByWork, "Market", "Work")
 
         subcount = 0
         If ByWork Then
@@ -292,6 +292,7 @@ Err_DoubleClick:
 
 Err_FillSubGrid:
         ShowCancelled = True
+        cLog.AddAction(Err, Reflection.MethodInfo.GetCurrentMethod)
         Resume Next
 
     End Sub

@@ -165,8 +165,6 @@ Err_Handler:
             Exit Sub
         End If
         w = FormToData()
-        ' Resume Next in the handler means a failed add or update still goes on to Save and
-        ' MakeClean.
         If Editing Then
             cProject.UpdateWork(w)
         Else
@@ -181,8 +179,8 @@ Err_Handler:
 
         Exit Sub
 Err_Handler:
+        ' A failed add or update stops here, so Save stays showing.
         clsShared.cLog.AddAction(Err, System.Reflection.MethodBase.GetCurrentMethod)
-        Resume Next
 
     End Sub
 
@@ -488,6 +486,8 @@ Err_Handler:
 
         'OK, source image selected. now copy it to the right location
         d = System.IO.Path.Combine(cProject.ImageFolder, clsShared.cFile.FileOnly(s))
+        ' A new or converted project has no image folder until it is opened again.
+        clsShared.cFile.MkMissingDir(cProject.ImageFolder)
         clsShared.cFile.CopyFile(s, d)
         ' Only the file name is returned. DisplayImage joins it to the project image folder.
         SelectAndCopyImage = clsShared.cFile.FileOnly(d)
@@ -506,8 +506,10 @@ Err_Handler:
         Dim Ratio As Single
         p = New PictureBox
 
-        ' The old image is cleared first, so a missing or empty file leaves the box blank.
+        ' The old image is cleared first, so a missing or empty file leaves the box blank and
+        ' saves no image.
         picThumbnail.Image = Nothing
+        picThumbnail.Tag = Nothing
         If clsShared.cFile.FileOnly(ImageFile) = "" Then Exit Sub
 
         ImageFile = System.IO.Path.Combine(cProject.ImageFolder, ImageFile)
@@ -516,7 +518,7 @@ Err_Handler:
         p.Image = System.Drawing.Bitmap.FromFile(ImageFile)
         ' Height is capped at the tab height less 16, with width scaled back to keep Ratio.
         ' Example: tab 597x350 with Ratio 0.75 gives 587x440, capped to 334 high and 445 wide.
-        Ratio = CSng(p.Height / p.Width)
+        Ratio = CSng(p.Image.Height / p.Image.Width)
 
         picThumbnail.Top = 8
         picThumbnail.Left = 5

@@ -61,9 +61,9 @@ Public Class ImportTests
     Private Sub WriteSubs()
         Dim F As Integer = FreeFile()
         FileOpen(F, Path.Combine(Folder, "subs.dat"), OpenMode.Binary)
-        For i As Integer = 1 To 2
+        For i As Integer = 1 To 3
             Seek(F, (i - 1) * 334 + 1)
-            FilePut(F, False)
+            FilePut(F, i = 3)
             FilePut(F, 300 + i)
             FilePut(F, 200 + i)
             FilePut(F, 100 + 3 - i)
@@ -94,6 +94,8 @@ Public Class ImportTests
         Assert.True(cProject.LoadProj(NewFile))
         Assert.Equal(2, cProject.MarketCount)
         Assert.Equal(2, cProject.WorkCount)
+        ' The third submission is flagged deleted.
+        Assert.Equal(2, cProject.SubCount)
         Dim m As clsMarket = cProject.MarketByID(102)
         Assert.Equal("Market 2", m.Title)
         Assert.Equal("Editor 2", m.Editor)
@@ -117,6 +119,9 @@ Public Class ImportTests
         Assert.Equal("Market 1", cProject.MarketByID(Out.MarketID).Title)
         Assert.False(Out.Sale)
         Assert.True(cProject.WorkByID(201).EverSold)
+
+        Assert.True(New clsWorks().ImportV2New(Path.Combine(Folder, "stories.dat")))
+        Assert.True(New clsSubs().ImportV2New(Path.Combine(Folder, "subs.dat")))
     End Sub
 
     <Fact>

@@ -153,22 +153,34 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub WorkSavedTwiceFromTheAddWindowIsAddedOnce()
+    Public Sub WorkSavedTwiceFromTheAddWindowIsAddedOnceWithItsPicture()
+        Using Wide As New Drawing.Bitmap(400, 100)
+            Wide.Save(Path.Combine(Folder, "wide.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim Thumbnail As Drawing.Size
         Using Driver As New DialogDriver
             Driver.Answer(Function(f) TypeOf f Is frmWork,
                           Sub(f)
                               Dim Window As frmWork = CType(f, frmWork)
                               Window.txtTitle.Text = "Tale"
+                              Window.TabControl1.SelectedTab = Window.TabPage4
+                              Window.cmdChoosePic.PerformClick()
+                              Thumbnail = Window.picThumbnail.Size
                               Window.cmdSave.PerformClick()
                               Window.txtWords.Text = "3000"
                               Window.cmdSave.PerformClick()
                               Window.cmdExit.PerformClick()
                           End Sub)
+            Driver.AnswerFileDialog(Path.Combine(Folder, "wide.png"), "Open")
             Main.mnuAddWork.PerformClick()
             Assert.Equal(0, Driver.Pending)
         End Using
         Assert.Equal(1, cProject.WorkCount)
         Assert.Equal("3000", cProject.WorkByIndex(1).Words)
+        ' The new project's image folder is made for the copy, and the thumbnail keeps the
+        ' picture's 4:1 shape.
+        Assert.Equal(Path.Combine(cProject.ImageFolder, "wide.png"), cProject.WorkByIndex(1).ImageFile)
+        Assert.InRange(Thumbnail.Height, Thumbnail.Width \ 4 - 1, Thumbnail.Width \ 4 + 1)
         Assert.Single(Main.ListView1.Items.Cast(Of ListViewItem).Where(Function(Item) Item.Text = "Tale"))
     End Sub
 
