@@ -25,7 +25,7 @@ Friend Class clsMarkets
 	Default Public ReadOnly Property MarketByID(ByVal ID As Integer) As clsMarket
 		Get
 			If MarketIDUsed(ID) Then
-				MarketByID = Markets("ID_" & CStr(ID))
+				MarketByID = Markets(ID_PREFIX & CStr(ID))
 			Else
 				MarketByID = BlankMarket
 			End If
@@ -51,7 +51,7 @@ Friend Class clsMarkets
 		If Market.IDCode <= 0 Then Market.IDCode = GenerateID
 		' Keys are "ID_" plus the ID, so ID 42 gives "ID_42". A duplicate ID makes Add fail; the
 		' error is logged and the market is not added.
-		Markets.Add(Market, "ID_" & CStr(Market.IDCode))
+		Markets.Add(Market, ID_PREFIX & CStr(Market.IDCode))
 		
 exitHandler: 
 		Exit Sub
@@ -62,7 +62,7 @@ errHandler:
 	
 	Public Sub RemoveMarketByID(ByVal IDCode As Integer)
 		If MarketIDUsed(IDCode) Then
-			Markets.Remove("ID_" & CStr(IDCode))
+			Markets.Remove(ID_PREFIX & CStr(IDCode))
 		End If
 	End Sub
 	
@@ -235,7 +235,7 @@ errHandler:
 	
 	'Checks whether a particular code is used in the Work Markets
 	Public Function MarketIDUsed(ByVal ID As Integer) As Boolean
-		MarketIDUsed = Markets.Contains("ID_" & CStr(ID))
+		MarketIDUsed = Markets.Contains(ID_PREFIX & CStr(ID))
 	End Function
 	
 	Private Function BlankMarket() As clsMarket

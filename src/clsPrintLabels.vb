@@ -44,7 +44,7 @@ Friend Class clsPrintLabels
 		Next i
 		
 		'the lines at the end are now blank
-		For i = 1 To 6
+		For i = 1 To numLineToPrint
 			If Lines(i) = "-" Then
 				Lines(i) = ""
 			End If

@@ -132,7 +132,7 @@ Friend Class clsProject
 
         ' Returns -1 when no market title matches. If two markets share a title, the first one in
         ' collection order wins.
-        MarketIDByTitle = -1
+        MarketIDByTitle = NOT_FOUND
         For Each cMarket In cMarkets
             If cText.StringsEqual(Title, cMarket.Title) Then
                 MarketIDByTitle = cMarket.IDCode
@@ -145,7 +145,7 @@ Friend Class clsProject
         Dim cWork As clsWork
 
         ' Returns -1 when no work title matches. If two works share a title, the first one wins.
-        WorkIDByTitle = -1
+        WorkIDByTitle = NOT_FOUND
         For Each cWork In Works
             If cText.StringsEqual(Title, cWork.Title) Then
                 WorkIDByTitle = cWork.IDCode
@@ -378,9 +378,9 @@ HandleErrors:
         Clear()
 
         Path = cFile.AddSlashIfMissing(Path)
-        cMarkets.ImportV2New(Path & "markets.dat")
-        cWorks.ImportV2New(Path & "stories.dat")
-        cSubm.ImportV2New(Path & "subs.dat") 'This one needs to be last!
+        cMarkets.ImportV2New(Path & FILE_MARKETS)
+        cWorks.ImportV2New(Path & FILE_WORKS)
+        cSubm.ImportV2New(Path & FILE_SUBS) 'This one needs to be last!
         MarkWorksSoldPublished()
 
         If cProject.SaveAs(NewFile) Then ImportSonar2 = True Else ImportSonar2 = False

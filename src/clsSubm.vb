@@ -24,7 +24,7 @@ Friend Class clsSubs
             ' An unknown ID returns a new, empty clsSub rather than Nothing. Callers cannot detect
             ' a miss by testing for Nothing.
             If SubIDUsed(IDCode) Then
-                SubByID = CType(Subs.Item("ID_" & CStr(IDCode)), clsSub)
+                SubByID = CType(Subs.Item(ID_PREFIX & CStr(IDCode)), clsSub)
             Else
                 SubByID = New clsSub
             End If
@@ -48,11 +48,11 @@ Friend Class clsSubs
         If Submission.IDCode <= 0 Then
             Submission.IDCode = GenerateID()
         End If
-        Subs.Add(Submission, "ID_" & Submission.IDCode)
+        Subs.Add(Submission, ID_PREFIX & Submission.IDCode)
     End Sub
 
     Public Sub RemoveSubByID(ByVal IDCode As Integer)
-        If SubIDUsed(IDCode) Then Subs.Remove("ID_" & CStr(IDCode))
+        If SubIDUsed(IDCode) Then Subs.Remove(ID_PREFIX & CStr(IDCode))
     End Sub
 
     Public Sub RemoveSubByIndex(ByVal Index As Short)
@@ -207,7 +207,7 @@ HandleErrors:
     End Function
 
     Public Function SubIDUsed(ByVal ID As Integer) As Boolean
-        SubIDUsed = Subs.Contains("ID_" & ID)
+        SubIDUsed = Subs.Contains(ID_PREFIX & ID)
     End Function
 
     Private Function GenerateID() As Integer

@@ -28,7 +28,7 @@ Friend Class clsWorks
     Default Public ReadOnly Property WorkByID(ByVal IDCode As Integer) As clsWork
         Get
             If WorkIDUsed(IDCode) = True Then
-                WorkByID = CType(Works("ID_" & IDCode), clsWork)
+                WorkByID = CType(Works(ID_PREFIX & IDCode), clsWork)
             Else
                 WorkByID = New clsWork
                 WorkByID.Title = "Unknown"
@@ -60,12 +60,12 @@ Friend Class clsWorks
         If Work.IDCode <= 0 Then
             Work.IDCode = Me.GenerateID()
         End If
-        Works.Add(Work, "ID_" & Work.IDCode)
+        Works.Add(Work, ID_PREFIX & Work.IDCode)
     End Sub
 
     ' Removes a work from the collection
     Public Sub RemoveWorkByID(ByVal IDCode As Integer)
-        If WorkIDUsed(IDCode) = True Then Works.Remove("ID_" & IDCode)
+        If WorkIDUsed(IDCode) = True Then Works.Remove(ID_PREFIX & IDCode)
     End Sub
 
     Public Sub RemoveWorkByIndex(ByVal Index As Short)
@@ -243,7 +243,7 @@ errHandler:
 
     Public Function WorkIDUsed(ByVal ID As Integer) As Boolean
 
-        WorkIDUsed = Works.Contains("ID_" & ID)
+        WorkIDUsed = Works.Contains(ID_PREFIX & ID)
 
     End Function
 

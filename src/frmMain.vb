@@ -66,7 +66,7 @@ Friend Class frmMain
 
         'Figure out the right settings folder location
         Dim f As New Spacejock.clsFindSettingsFolder(cLog)
-        DataPath = f.FindSettingsFolder("Sonar3.ini", False)
+        DataPath = f.FindSettingsFolder(INI_FILE, False)
 
         'Check the folder exists, or create it, then see if you can write to it
         cFile.MkMissingDir(DataPath)
@@ -97,7 +97,7 @@ Friend Class frmMain
         InitialScreenSetup()
 
         'Load settings
-        SETTINGS_FILE = System.IO.Path.Combine(DataPath, "Sonar3.ini")
+        SETTINGS_FILE = System.IO.Path.Combine(DataPath, INI_FILE)
         cSettings.LoadSettings(SETTINGS_FILE)
 
         'Check command line args to see if there's a file specified
@@ -438,7 +438,7 @@ GetOut:
         ' Cancelling the file dialog gives an empty name, which fails this check and exits.
         FileOnly = LCase(cFile.FileOnly(Filename))
 
-        If FileOnly <> "stories.dat" And FileOnly <> "markets.dat" And FileOnly <> "subs.dat" Then
+        If FileOnly <> FILE_WORKS And FileOnly <> FILE_MARKETS And FileOnly <> FILE_SUBS Then
             MsgBox("You MUST select one of stories.dat, markets.dat or subs.dat.")
             Exit Sub
         End If

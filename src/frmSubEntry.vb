@@ -172,12 +172,12 @@ ErrHandler:
             Exit Sub
         End If
 
-        If cmbMarkets.SelectedIndex = -1 Then
+        If cmbMarkets.SelectedIndex = NOT_FOUND Then
             MsgBox("Please select the market from the drop-down list")
             Exit Sub
         End If
 
-        If cmbWorkTitle.SelectedIndex = -1 Then
+        If cmbWorkTitle.SelectedIndex = NOT_FOUND Then
             MsgBox("Please select the work from the drop-down list")
             Exit Sub
         End If

@@ -77,8 +77,7 @@ Err_cmbTitle_SelectionChangeCommitted:
         If DID <= 0 Then Exit Sub
 
         Response = MsgBox("Are you sure you wish to delete this submission?", MsgBoxStyle.OkCancel)
-        ' 1 is the OK result of an OkCancel box.
-        If Response = 1 Then
+        If Response = MsgBoxResult.Ok Then
             cProject.DeleteSubByID(DID)
             FillSubGrid()
         End If

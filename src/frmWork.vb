@@ -479,7 +479,7 @@ Err_Handler:
         ' Falls back to My Documents when the stored folder no longer exists.
         If Not clsShared.cFile.FolderExists(f) Then f = My.Computer.FileSystem.SpecialDirectories.MyDocuments
 
-        s = clsShared.cFileSel.GetFile(f, "*.jpg;*.gif;*.bmp;*.png")
+        s = clsShared.cFileSel.GetFile(f, ImageExtensions)
         ' An empty result means the user cancelled, and the caller then leaves the picture
         ' unchanged.
         If s = "" Then Exit Function

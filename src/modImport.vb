@@ -56,14 +56,14 @@ Module modImport
 
 			Dim cSub As New clsSub
 			cSub.MarketID = cProject.MarketIDByTitle(MarketTitle)
-			If cSub.MarketID = -1 Then
+			If cSub.MarketID = NOT_FOUND Then
 				Dim cMarket As New clsMarket
 				cMarket.Title = MarketTitle
 				cProject.AddMarket(cMarket)
 				cSub.MarketID = cMarket.IDCode
 			End If
 			cSub.WorkID = cProject.WorkIDByTitle(WorkTitle)
-			If cSub.WorkID = -1 Then
+			If cSub.WorkID = NOT_FOUND Then
 				Dim cWork As New clsWork
 				cWork.Title = WorkTitle
 				cProject.AddWork(cWork)
@@ -93,7 +93,7 @@ Module modImport
 		For i = 0 To UBound(Headers)
 			If StrComp(Trim(Headers(i)), Name, CompareMethod.Text) = 0 Then Return i
 		Next i
-		Return -1
+		Return NOT_FOUND
 	End Function
 
 	''' <summary>
