@@ -223,14 +223,14 @@ errHandler:
 	
 	'Generates a unique IDCode for new markets
 	Private Function GenerateID() As Integer
-		Dim z As Integer
+		Dim ID As Integer
 		
 		'Generate random codes until an unused one is found
 		Do 
-			z = modSubs.RandomIDCode()
-		Loop While MarketIDUsed(z)
+			ID = modSubs.RandomIDCode()
+		Loop While MarketIDUsed(ID)
 		
-		GenerateID = z
+		GenerateID = ID
 	End Function
 	
 	'Checks whether a particular code is used in the Work Markets

@@ -67,30 +67,30 @@ Friend Class clsSubs
         On Error GoTo HandleErrors
 
         Dim Temp As clsSub
-        Dim SingleMachine() As String
-        Dim CurMachine As Int32
+        Dim SubChunks() As String
+        Dim CurChunk As Int32
 
         CreateFromXML = True
         Clear()
 
         ' Gives the array a value before ExtractXMLArray fills it.
-        SingleMachine = Split("dummy", ",")
+        SubChunks = Split("dummy", ",")
 
-        'Split the file into its individual machine chunks
-        cHtml.ExtractXMLArray(XMLData, "<SUBMISSIONS>", "</SUBMISSIONS>", "</SUBMISSION>", SingleMachine)
-        For CurMachine = 0 To UBound(SingleMachine)
+        'Split the file into its individual submission chunks
+        cHtml.ExtractXMLArray(XMLData, "<SUBMISSIONS>", "</SUBMISSIONS>", "</SUBMISSION>", SubChunks)
+        For CurChunk = 0 To UBound(SubChunks)
             ' Chunks without an opening SUBMISSION tag are skipped, such as text left over after
             ' the last closing tag.
-            If InStr(1, SingleMachine(CurMachine), "<SUBMISSION>", vbTextCompare) > 0 Then
+            If InStr(1, SubChunks(CurChunk), "<SUBMISSION>", vbTextCompare) > 0 Then
                 Temp = New clsSub
-                Temp.CreateFromXML(SingleMachine(CurMachine))
+                Temp.CreateFromXML(SubChunks(CurChunk))
                 ' A duplicate IDCode in the file raises an error here. The handler marks the load
                 ' as failed and continues, so that submission is dropped.
                 AddSub(Temp)
             End If
         Next
 
-        SingleMachine = Nothing
+        SubChunks = Nothing
         Exit Function
 HandleErrors:
         ' Any error makes the result False, but the loop carries on with the remaining
@@ -213,9 +213,8 @@ HandleErrors:
     Private Function GenerateID() As Integer
         Dim RetVal As Integer
         Do
-            ' Get a random number. There are over a million possible combinations
-            ' ((2^31) - 1) to pick from, so the chances of picking one that's
-            ' already used is pretty low.
+            ' Get a random number. There are 100,001 possible codes to pick from, so
+            ' the chances of picking one that's already used is pretty low.
             RetVal = RandomIDCode()
             'Check that it's not currently used.
         Loop While SubIDUsed(RetVal)

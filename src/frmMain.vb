@@ -27,9 +27,9 @@ Friend Class frmMain
 
     Public Sub cmdAbout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdAbout.Click
         ' Shown modeless, so the main window stays usable while About is open.
-        Dim picChat As New Spacejock.frmAbout(cLog)
-        picChat.HideDonate()
-        picChat.Show()
+        Dim frmAbout As New Spacejock.frmAbout(cLog)
+        frmAbout.HideDonate()
+        frmAbout.Show()
     End Sub
 
     Private Sub frmMain_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
@@ -420,7 +420,7 @@ GetOut:
         Dim Filename As String
         Dim FileOnly As String
         Dim ProjFile As String
-        Dim SS As String
+        Dim StartFolder As String
 
         DatPath = System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.ProgramFiles, "Sonar2")
 
@@ -430,10 +430,10 @@ GetOut:
         cWorksS2 = New clsWorks
         cSubsS2 = New clsSubs
 
-        SS = DatPath
-        If Not cFile.FolderExists(SS) Then SS = cSpecialFolders.MyDocsFolder
+        StartFolder = DatPath
+        If Not cFile.FolderExists(StartFolder) Then StartFolder = cSpecialFolders.MyDocsFolder
 
-        Filename = cFileSel.AskForFilename("Select stories.dat, markets.dat or subs.dat", SS, "*.dat")
+        Filename = cFileSel.AskForFilename("Select stories.dat, markets.dat or subs.dat", StartFolder, "*.dat")
 
         ' Cancelling the file dialog gives an empty name, which fails this check and exits.
         FileOnly = LCase(cFile.FileOnly(Filename))
@@ -579,7 +579,7 @@ GetOut:
         cWWW.WebSiteVisit(Me.Handle.ToInt32, "http://www.bluefinapps.example/Articles.html?Sonar" & cSubs.AppVersion)
     End Sub
 
-    Private Sub Timer3_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerUpdate.Tick
+    Private Sub TimerUpdate_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles TimerUpdate.Tick
         ' One-shot timer: it fires once, 5000 ms after startup, and then disables itself.
         TimerUpdate.Enabled = False
         If Updater.NoAutoCheck() Then Exit Sub
@@ -694,7 +694,7 @@ GetOut:
         Dim LatestSubID As Integer
         Dim TotalIncome As Decimal
         Dim AddedRow As Boolean
-        Dim FirstLoop As Boolean
+        Dim ShowRow As Boolean
         Dim lvwItem As ListViewItem
         Dim EverSold As Boolean
         Dim Worklist As New Collection
@@ -758,18 +758,18 @@ GetOut:
                 NeverAdded = False
             Else
                 'Prepare to add a row for this Work + Sub <- LatestSub
-                FirstLoop = False
+                ShowRow = False
 
                 LatestSub = cProject.SubByID(LatestSubID)
                 cMarket = cProject.MarketByID(LatestSub.MarketID)
 
                 NumDays = NumDaysOut(LatestSub.DateSent, LatestSub.Dateback)
 
-                ' This sets FirstLoop for any work that ever sold. Under the Sold filter, such a
+                ' This sets ShowRow for any work that ever sold. Under the Sold filter, such a
                 ' work is listed whatever its latest submission's outcome.
                 If ((WithWhat = eWithWhat.AllWorks) Or (WithWhat = eWithWhat.SoldWorks And cWork.EverSold)) Then
                     WorkStatus = "$ Previously Sold"
-                    FirstLoop = True
+                    ShowRow = True
                 End If
 
                 ' A Dateback at or before OADate 0 means the submission hasn't come back yet, so
@@ -777,25 +777,25 @@ GetOut:
                 If LatestSub.Dateback <= DateTime.FromOADate(0.0#) Then
                     WorkStatus = "> Sent to " + cMarket.Title + " on " & cDateSubs.ShortFormatDate(LatestSub.DateSent) & " (Out " & NumDays & " days)"
                     If ((WithWhat = eWithWhat.AllWorks) Or (WithWhat = eWithWhat.waiting)) Then
-                        FirstLoop = True
+                        ShowRow = True
                     End If
                 Else 'lstsub.Dateback is <> 0
                     If LatestSub.Sale Then
                         WorkStatus = "$ Sold to " & Trim(cMarket.Title) & " on " & cDateSubs.ShortFormatDate(LatestSub.Dateback) & " (Out " & NumDays & " days)"
                         If ((WithWhat = eWithWhat.AllWorks) Or (WithWhat = eWithWhat.SoldWorks)) Then
-                            FirstLoop = True
+                            ShowRow = True
                         End If
                     Else 'Not a sale
                         WorkStatus = "< Returned by " + cMarket.Title + " on " & cDateSubs.ShortFormatDate(LatestSub.Dateback) & " (Out " & NumDays & " days) " & IIf(cWork.Trunked, " (TRUNKED)", "")
                         ' A returned work is "not out" only if it isn't trunked. Trunked returns
                         ' appear only under the Trunked filter or Show All.
                         If ((WithWhat = eWithWhat.AllWorks) Or (WithWhat = eWithWhat.Notout And Not cWork.Trunked) Or (WithWhat = eWithWhat.Trunked And cWork.Trunked)) Then
-                            FirstLoop = True
+                            ShowRow = True
                         End If
                     End If
                 End If
 
-                If FirstLoop Then
+                If ShowRow Then
                     EnterSubRow(cWork, WorkStatus, LatestSub, TotalIncome)
                     AddedRow = True
                 End If
@@ -954,15 +954,15 @@ GetOut:
 
     Private Sub PrintList()
         Dim lvwItem As ListViewItem
-        Dim strReport As New Spacejock.clsReport(cLog, cSettings, "Sonar subs list")
+        Dim Report As New Spacejock.clsReport(cLog, cSettings, "Sonar subs list")
         Dim strSTitle As String = ""
         Dim ex As Exception
 
         Try
             cSubs.BusyMouse()
 
-            strReport.AddTitle()
-            strReport.AddBR(1)
+            Report.AddTitle()
+            Report.AddBR(1)
             strSTitle = "Status of "
             Select Case CurrentStyle
                 Case eWithWhat.AllWorks
@@ -977,34 +977,34 @@ GetOut:
                     strSTitle = strSTitle + "trunked works."
 
             End Select
-            strReport.AddCentered(strSTitle)
-            strReport.AddBR(1)
+            Report.AddCentered(strSTitle)
+            Report.AddBR(1)
 
-            strReport.OpenTable("")
+            Report.OpenTable("")
             'Headers
-            strReport.OpenRow("")
-            strReport.AddCell("Work Title", "")
-            strReport.AddCell("Details", "")
-            strReport.AddCell("Sale?", "")
-            strReport.AddCell("Published?", "")
-            strReport.CloseRow()
+            Report.OpenRow("")
+            Report.AddCell("Work Title", "")
+            Report.AddCell("Details", "")
+            Report.AddCell("Sale?", "")
+            Report.AddCell("Published?", "")
+            Report.CloseRow()
 
             ' Prints the rows as filtered and sorted on screen, using the Title, Details, Sold and
             ' Published columns.
             For Each lvwItem In ListView1.Items
-                strReport.OpenRow("")
-                strReport.AddCell(lvwItem.Text, "")
-                strReport.AddCell(lvwItem.SubItems(2).Text, "")
-                strReport.AddCell(lvwItem.SubItems(3).Text, "")
-                strReport.AddCell(lvwItem.SubItems(4).Text, "")
-                strReport.CloseRow()
+                Report.OpenRow("")
+                Report.AddCell(lvwItem.Text, "")
+                Report.AddCell(lvwItem.SubItems(2).Text, "")
+                Report.AddCell(lvwItem.SubItems(3).Text, "")
+                Report.AddCell(lvwItem.SubItems(4).Text, "")
+                Report.CloseRow()
             Next
 
-            strReport.CloseTable()
-            strReport.AddFooter(ProgName)
+            Report.CloseTable()
+            Report.AddFooter(ProgName)
 
 
-            strReport.Show()
+            Report.Show()
             cSubs.NormalMouse()
 
         Catch ex

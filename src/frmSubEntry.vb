@@ -191,15 +191,15 @@ ErrHandler:
             End If
         End If
 
-        Dim clsTemp As clsSub = FormToData()
+        Dim cSub As clsSub = FormToData()
         ' ShowSub also saves as an update of the existing record.
         If Editing Or LimitedEditing Then
-            modGlobals.cProject.UpdateSub(clsTemp)
+            modGlobals.cProject.UpdateSub(cSub)
         Else
-            modGlobals.cProject.AddSub(clsTemp)
+            modGlobals.cProject.AddSub(cSub)
             ' Later saves from this window update the submission just added.
             Editing = True
-            CurrentID = clsTemp.IDCode
+            CurrentID = cSub.IDCode
         End If
         ' The whole project is saved on every Save. The dialog stays open with Save hidden until
         ' the next change.

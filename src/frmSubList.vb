@@ -67,18 +67,18 @@ Err_cmbTitle_SelectionChangeCommitted:
     Private Sub cmdDelete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDelete.Click
         On Error GoTo Err_cmdDelete_Click
 
-        Dim DID As String
+        Dim SubID As String
         Dim Response As Short
 
         If ListView1.FocusedItem Is Nothing Then Exit Sub
 
-        DID = ListView1.FocusedItem.Tag
+        SubID = ListView1.FocusedItem.Tag
 
-        If DID <= 0 Then Exit Sub
+        If SubID <= 0 Then Exit Sub
 
         Response = MsgBox("Are you sure you wish to delete this submission?", MsgBoxStyle.OkCancel)
         If Response = MsgBoxResult.Ok Then
-            cProject.DeleteSubByID(DID)
+            cProject.DeleteSubByID(SubID)
             FillSubGrid()
         End If
         Exit Sub
@@ -91,20 +91,20 @@ Err_cmdDelete_Click:
     Private Sub cmdEdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEdit.Click
         On Error GoTo Err_cmdEdit_Click
 
-        Dim DID As String
+        Dim SubID As String
         Dim Index As Short
 
         If ListView1.FocusedItem Is Nothing Then Exit Sub
 
-        DID = ListView1.FocusedItem.Tag
+        SubID = ListView1.FocusedItem.Tag
         ' The index is captured before the grid is refilled, and the row at this position is
         ' reselected afterwards.
         Index = ListView1.FocusedItem.Index
 
-        If DID = 0 Then Exit Sub
+        If SubID = 0 Then Exit Sub
 
         Dim frmSubEdit As New frmSubEntry
-        frmSubEdit.EditSub(DID)
+        frmSubEdit.EditSub(SubID)
         frmSubEdit.Close()
 
         FillSubGrid()
@@ -188,14 +188,14 @@ Err_FillCombo:
 
         If ListView1.FocusedItem Is Nothing Then Exit Sub
 
-        Dim DID As Integer = CInt(ListView1.FocusedItem.Tag)
+        Dim SubID As Integer = CInt(ListView1.FocusedItem.Tag)
 
-        If DID = 0 Then Exit Sub
+        If SubID = 0 Then Exit Sub
 
         Dim Index As Short = ListView1.FocusedItem.Index
 
         Dim frmSubEdit As New frmSubEntry
-        frmSubEdit.EditSub(DID)
+        frmSubEdit.EditSub(SubID)
         FillSubGrid()
 
         ListView1.Items(Index).Selected = True

@@ -225,7 +225,7 @@ Err_Handler:
 
     End Sub
 
-    Private Sub lstSubs_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListView1.DoubleClick
+    Private Sub ListView1_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ListView1.DoubleClick
         On Error GoTo Err_Handler
 
         Dim f As frmSubEntry

@@ -5,7 +5,7 @@ Module modConvertFromV2
     ''' Reads the array as big-endian: the last element is least significant, the first is most
     ''' significant. Example: {1, 0} gives 256; {255, 255} gives -1 signed and 65535 unsigned.
     ''' </summary>
-    Public Function BytesToNum(ByRef ByteArray() As Byte, ByVal Unsigned_Renamed As Boolean) As Double
+    Public Function BytesToNum(ByRef ByteArray() As Byte, ByVal Unsigned As Boolean) As Double
         On Error GoTo Failed_Proc
 
         '   Purpose:    Convert a byte array into a number
@@ -31,7 +31,7 @@ Module modConvertFromV2
                 Total = Total + (ByteArray(C) * Offset)
             Else
                 'msb byte
-                If (ByteArray(C) > 127) And Not Unsigned_Renamed Then
+                If (ByteArray(C) > 127) And Not Unsigned Then
                     ' Taking 256 from the top byte gives the whole value a two's complement sign.
                     Total = Total + ((ByteArray(C) - 256) * Offset)
                 Else
