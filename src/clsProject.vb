@@ -341,10 +341,10 @@ HandleErrors:
         On Error GoTo HandleErrors
 
         ' The zip holds the project file, the settings file and the current log.
-        Dim cFilename As New Collection
-        cFilename.Add(ProjectFile)
-        cFilename.Add(SETTINGS_FILE)
-        cFilename.Add(cLog.CurrentLogFilename)
+        Dim cFilenames As New Collection
+        cFilenames.Add(ProjectFile)
+        cFilenames.Add(SETTINGS_FILE)
+        cFilenames.Add(cLog.CurrentLogFilename)
 
         Dim DestFolder As String
         Dim BackupFile As String
@@ -358,7 +358,7 @@ HandleErrors:
         BackupFile = System.IO.Path.Combine(AutobackupFolder(DataPath), Format(Now, "ddd") & " " & BackupPrefix & " " & cFile.FileWithoutExt(cFile.FileOnly(ProjectFile)) & ".zip")
 
         Dim cBack As New SJZip.clsBackup
-        If cBack.BackupToZip(cFilename, BackupFile) Then
+        If cBack.BackupToZip(cFilenames, BackupFile) Then
             cLog.LogEvent("Backup to " & BackupFile & " complete")
             BackupProject = True
             mvarLatestBackupFile = BackupFile
