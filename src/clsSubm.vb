@@ -24,7 +24,7 @@ Friend Class clsSubs
             ' An unknown ID returns a new, empty clsSub rather than Nothing. Callers cannot detect
             ' a miss by testing for Nothing.
             If SubIDUsed(IDCode) Then
-                SubByID = CType(Subs.Item(ID_PREFIX & CStr(IDCode)), clsSub)
+                SubByID = Subs.Item(ID_PREFIX & CStr(IDCode))
             Else
                 SubByID = New clsSub
             End If
@@ -37,7 +37,7 @@ Friend Class clsSubs
             If (Index > Subs.Count) Then
                 SubByIndex = New clsSub
             Else
-                SubByIndex = CType(Subs.Item(Index), clsSub)
+                SubByIndex = Subs.Item(Index)
             End If
         End Get
     End Property

@@ -28,7 +28,7 @@ Friend Class clsWorks
     Default Public ReadOnly Property WorkByID(ByVal IDCode As Integer) As clsWork
         Get
             If WorkIDUsed(IDCode) = True Then
-                WorkByID = CType(Works(ID_PREFIX & IDCode), clsWork)
+                WorkByID = Works(ID_PREFIX & IDCode)
             Else
                 WorkByID = New clsWork
                 WorkByID.Title = "Unknown"
@@ -43,7 +43,7 @@ Friend Class clsWorks
             If Index > Works.Count Then
                 WorkByIndex = New clsWork()
             Else
-                WorkByIndex = CType(Works(Index), clsWork)
+                WorkByIndex = Works(Index)
             End If
         End Get
     End Property

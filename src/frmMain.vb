@@ -413,9 +413,6 @@ GetOut:
             Exit Sub
         End If
 
-        Dim cMarketS2 As clsMarkets
-        Dim cWorksS2 As clsWorks
-        Dim cSubsS2 As clsSubs
         Dim DatPath As String
         Dim Filename As String
         Dim FileOnly As String
@@ -425,10 +422,6 @@ GetOut:
         DatPath = System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.ProgramFiles, "Sonar2")
 
         MsgBox("To import Sonar2 data, on the next screen navigate to your Sonar2 data folder (usually " & DatPath & ") and select one of the three DAT files. The other two will be loaded automatically.")
-
-        cMarketS2 = New clsMarkets
-        cWorksS2 = New clsWorks
-        cSubsS2 = New clsSubs
 
         StartFolder = DatPath
         If Not cFile.FolderExists(StartFolder) Then StartFolder = cSpecialFolders.MyDocsFolder
@@ -696,7 +689,6 @@ GetOut:
         Dim AddedRow As Boolean
         Dim ShowRow As Boolean
         Dim lvwItem As ListViewItem
-        Dim EverSold As Boolean
         Dim Worklist As New Collection
         Dim cMarket As clsMarket
         Dim SingleSub As clsSub
@@ -836,7 +828,6 @@ GetOut:
             Case Else
         End Select
         cLog.AddAction(Err, System.Reflection.MethodInfo.GetCurrentMethod)
-        EverSold = True
         Resume Next
     End Sub
 

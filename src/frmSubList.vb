@@ -32,8 +32,6 @@ Friend Class frmSubList
 
         FillCombo()
         If (cmbTitle.Items.Count > 0) Then
-            Dim SID As Long
-            SID = cProject.SubByIndex(cmbTitle.SelectedIndex + 1).IDCode
             FillSubGrid()
         End If
 
@@ -51,10 +49,7 @@ Err_ShowSubs:
 
         If SuppressChange = True Then Exit Sub
 
-        Dim SID As Long
-
         If cmbTitle.Items.Count > 0 Then
-            SID = cProject.SubByIndex(cmbTitle.SelectedIndex + 1).IDCode
             FillSubGrid()
         End If
         Exit Sub
@@ -211,15 +206,8 @@ Err_DoubleClick:
     Private Sub FillSubGrid()
         On Error GoTo Err_FillSubGrid
 
-        Dim ShowCancelled As Boolean
         Dim subcount As Short
-        Dim SentDate As Date
-        Dim Market As String
-        Dim Dateback As Date
-        Dim Sale As Boolean
-        Dim IDCode As Integer
         Dim Daysout As Integer
-        Dim CancelledRow As Boolean
         Dim row As System.Windows.Forms.ListViewItem
         Dim column As Short
         Dim FocusID As Integer
@@ -290,7 +278,6 @@ Err_DoubleClick:
         Exit Sub
 
 Err_FillSubGrid:
-        ShowCancelled = True
         cLog.AddAction(Err, Reflection.MethodInfo.GetCurrentMethod)
         Resume Next
 

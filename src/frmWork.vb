@@ -88,17 +88,15 @@ Err_Handler:
         On Error GoTo Err_Handler
 
         Dim f As frmSubEntry
-        Dim w As Integer
         ' A new work has no ID yet (CurrentID is -1), so submissions can only be added while
         ' editing.
         If Editing Then
-            w = CurrentID
             f = New frmSubEntry
-            f.AddSubWithWorkID(w)
+            f.AddSubWithWorkID(CurrentID)
             f.Close()
             f = Nothing
             ' Reloaded because the modal entry form may have added a submission.
-            LoadSubs(w)
+            LoadSubs(CurrentID)
         End If
 
 
@@ -344,7 +342,6 @@ Err_Handler:
 
         Dim i As System.Windows.Forms.ListViewItem
         Dim s As clsSub
-        Dim t As String
         Dim Sold As Short
         Dim Subbed As Short
         Dim Earnings As Decimal
@@ -502,9 +499,8 @@ Err_Handler:
 
         On Error GoTo Err_Handler
 
-        Dim p As PictureBox
+        Dim Img As Image
         Dim Ratio As Single
-        p = New PictureBox
 
         ' The old image is cleared first, so a missing or empty file leaves the box blank and
         ' saves no image.
@@ -515,10 +511,10 @@ Err_Handler:
         ImageFile = System.IO.Path.Combine(cProject.ImageFolder, ImageFile)
         If Not clsShared.cFile.FileExists(ImageFile) Then Exit Sub
 
-        p.Image = System.Drawing.Bitmap.FromFile(ImageFile)
+        Img = System.Drawing.Bitmap.FromFile(ImageFile)
         ' Height is capped at the tab height less 16, with width scaled back to keep Ratio.
         ' Example: tab 597x350 with Ratio 0.75 gives 587x440, capped to 334 high and 445 wide.
-        Ratio = CSng(p.Image.Height / p.Image.Width)
+        Ratio = CSng(Img.Height / Img.Width)
 
         picThumbnail.Top = 8
         picThumbnail.Left = 5
@@ -529,11 +525,10 @@ Err_Handler:
             picThumbnail.Width = CInt(picThumbnail.Height / Ratio)
         End If
 
-        picThumbnail.Image = p.Image
+        picThumbnail.Image = Img
         ' Tag holds the combined path, and FormToData saves it as ImageFile. Path.Combine returns
         ' a rooted second argument unchanged, so this path still resolves when it is loaded again.
         picThumbnail.Tag = ImageFile
-        p.Image = Nothing
 
         Exit Sub
 Err_Handler:

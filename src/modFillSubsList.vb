@@ -21,7 +21,7 @@ Module modFillSubsList
             lineAdd = Trim(Work.Title) & " to " & Trim(cMarket.Title) & " on " & cDateSubs.ShortFormatDate(cSub.DateSent)
             ' A return date at or before the OLE zero date counts as not returned, so the line
             ' shows "Still out".
-            If CLng(cSub.Dateback.ToOADate) > 0 And CLng(cSub.Dateback.ToOADate) > 0 Then
+            If CLng(cSub.Dateback.ToOADate) > 0 Then
                 lineAdd = lineAdd & " (Returned " & cDateSubs.ShortFormatDate(cSub.Dateback)
                 If cSub.Sale Then
                     lineAdd = lineAdd & " - Sale)"
