@@ -45,7 +45,7 @@ Err_ShowSubs:
     End Sub
 
     Private Sub cmbTitle_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbTitle.SelectedIndexChanged
-        On Error GoTo Err_cmbTitle_SelectionChangeCommitted
+        On Error GoTo Err_cmbTitle_SelectedIndexChanged
 
         If SuppressChange = True Then Exit Sub
 
@@ -54,7 +54,7 @@ Err_ShowSubs:
         End If
         Exit Sub
 
-Err_cmbTitle_SelectionChangeCommitted:
+Err_cmbTitle_SelectedIndexChanged:
         cLog.AddAction(Err, Reflection.MethodInfo.GetCurrentMethod)
         Resume Next
     End Sub
